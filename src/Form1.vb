@@ -135,8 +135,8 @@ Public Class Form1
 
         DSOSDK_Class.uDsoSDKGetRecordLength(iRecLength)
         ' Both channels share one array back to back, with channel 1 starting at iRecLength.
-        ' ReDim's upper bound gives 2 * iRecLength + 1 elements, so the paint loop's last index, 2
-        ' * iRecLength, stays in range.
+        ' ReDim's upper bound gives 2 * iRecLength + 1 elements: each channel's iRecLength samples
+        ' and one spare element that the paint loop doesn't read.
         ReDim dbWaveData(iRecLength * 2)
 
         ReDim iVoltDiv(2)
@@ -192,16 +192,16 @@ Public Class Form1
         Next i
 
         'draw waveform
-        Dim ptCommon(iRecLength) As Point
+        Dim ptCommon(iRecLength - 1) As Point
         Dim iLen As Integer = iRecLength
         Dim dbX As Double
 
         If fDataReady Then
             For iCh = 0 To 1
-                For i = 0 To iRecLength
+                For i = 0 To iRecLength - 1
 
-                    ' Sample 0 lands on the left edge and sample iRecLength on the right edge.
-                    dbX = Convert.ToDouble(i) / Convert.ToDouble(iRecLength) * rect.Width + rect.Left
+                    ' Sample 0 lands on the left edge and sample iRecLength - 1 on the right edge.
+                    dbX = Convert.ToDouble(i) / Convert.ToDouble(iRecLength - 1) * rect.Width + rect.Left
                     ptCommon(i).X = dbX
 
                     ' Channel iCh's samples start at index iLen * iCh. Dividing by the volts/div,

@@ -71,10 +71,10 @@ Public Class Form1Tests
     End Function
 
     ' The rows of the plot area in which the form, as painted now, has a pixel of the colour in
-    ' the given columns (when none are given, in any column short of the right edge).
+    ' the given columns (in any column when none are given).
     Private Function RowsOf(ByVal colour As Color, ByVal ParamArray columns() As Integer) As List(Of Integer)
         Dim plot As Rectangle = form.Controls("picWaveform").Bounds
-        If columns.Length = 0 Then columns = Enumerable.Range(plot.Left, plot.Width - 1).ToArray()
+        If columns.Length = 0 Then columns = Enumerable.Range(plot.Left, plot.Width + 1).ToArray()
         Dim rows As New List(Of Integer)
         Using shot As New Bitmap(form.ClientSize.Width, form.ClientSize.Height)
             form.DrawToBitmap(shot, New Rectangle(Point.Empty, shot.Size))
@@ -120,6 +120,21 @@ Public Class Form1Tests
             Dim swing As Double = trace.Divisions / 5 * plot.Height / 2
             Assert.InRange(rows.Min(), centre - swing - 2, centre - swing + 2)
             Assert.InRange(rows.Max(), centre + swing - 2, centre + swing + 2)
+        Next
+    End Sub
+
+    ' Each trace ends at the right edge on its own last sample, with no jump there to the other
+    ' channel's first sample or to the centre line.
+    <Fact>
+    Public Sub EachTraceEndsOnItsOwnLastSample()
+        Click("bnInit")
+        ReadIni(TestIni)
+        Click("bnSCapture")
+        PumpUntil(Function() form.Controls("bnSCapture").Enabled)
+        Dim plot As Rectangle = form.Controls("picWaveform").Bounds
+        For Each colour As Color In {Color.Yellow, Color.Cyan}
+            Dim rows As List(Of Integer) = RowsOf(colour, plot.Right - 1, plot.Right)
+            Assert.InRange(If(rows.Count = 0, 0, rows.Max() - rows.Min()), 0, 5)
         Next
     End Sub
 
