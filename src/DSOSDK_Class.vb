@@ -360,17 +360,17 @@ Public Class DSOSDK_Class
 
     ' bool __stdcall uDsoSDKGetVoltPos(int iCh, int *iPosition);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetVoltPos(ByVal iCh As Integer, ByRef iPosition As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetVoltPos(ByVal iCh As Integer, ByRef iPosition As Integer) As Boolean
     End Function
     ' bool __stdcall uDsoSDKGetVoltOfs(int iCh, int *iVoltOfs_uV);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetVoltOfs(ByVal iCh As Integer, ByRef iVoltOfs_uV As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetVoltOfs(ByVal iCh As Integer, ByRef iVoltOfs_uV As Integer) As Boolean
     End Function
 
 
     ' bool __stdcall uDsoSDKGetSampleRate(Int64 *i64SampleRate);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetSampleRate(ByRef i64SampleRate As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetSampleRate(ByRef i64SampleRate As Long) As Boolean
     End Function
 
 
@@ -382,25 +382,25 @@ Public Class DSOSDK_Class
 
     ' bool __stdcall uDsoSDKGetWaitMode(int *iWaitMode, Int64 *i64CustomWaitTime_ps);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetWaitMode(ByRef iWaitMode As IntPtr, ByRef i64CustomWaitTime_ps As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetWaitMode(ByRef iWaitMode As IntPtr, ByRef i64CustomWaitTime_ps As Long) As Boolean
     End Function
 
 
     ' bool __stdcall uDsoSDKGetDelayTime(Int64 *i64DelayTime_ps);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetDelayTime(ByRef i64DelayTime_ps As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetDelayTime(ByRef i64DelayTime_ps As Long) As Boolean
     End Function
 
 
     ' bool __stdcall uDsoSDKGetHoldoffTime(Int64 *i64HoldOffTime_ps);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetHoldoffTime(ByRef i64HoldOffTime_ps As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetHoldoffTime(ByRef i64HoldOffTime_ps As Long) As Boolean
     End Function
 
 
     ' bool __stdcall uDsoSDKGetTrigPos(Int64 *i64TrigPosition);
     <DllImport("DSOSDK.dll")> _
-    Public Shared Function uDsoSDKGetTrigPos(ByRef i64TrigPosition As IntPtr) As Boolean
+    Public Shared Function uDsoSDKGetTrigPos(ByRef i64TrigPosition As Long) As Boolean
     End Function
 
 
