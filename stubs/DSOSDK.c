@@ -1,9 +1,9 @@
 /*
  * DSOSDK.c - a plain stand-in for the oscilloscope maker's native DSOSDK.dll, which needs the
  * USB device and its Windows driver. It simulates one two-channel device and exports only the
- * functions that Form1 calls, with the prototypes that DSOSDK_Class.vb's comments give (bool
- * crosses as a 4-byte int). The build (src/DSOSDKVB2008.vbproj) compiles it with gcc into a
- * shared library named DSOSDK.dll beside the program, where Mono finds it.
+ * functions that Form1 calls, with the prototypes that DSOSDK_Class.vb's comments give. The
+ * build (src/DSOSDKVB2008.vbproj) compiles it with gcc into a shared library named DSOSDK.dll
+ * beside the program, where Mono finds it.
  *
  * uDsoSDKReadIniFile reads these keys, one "Key=Value" per line (other lines are ignored):
  *   RecordLength        samples per channel, at least 2
@@ -13,6 +13,7 @@
  *   Ch1Cycles           cycles of that sine per record (Ch2Cycles likewise)
  */
 #include <math.h>
+#include <stdbool.h>
 #include <stdio.h>
 #include <string.h>
 
@@ -35,7 +36,7 @@ int uDsoSDKInit(void)
     return 1;
 }
 
-int uDsoSDKShutdown(void)
+bool uDsoSDKShutdown(void)
 {
     if (!fOpen)
         return 0;
@@ -43,7 +44,7 @@ int uDsoSDKShutdown(void)
     return 1;
 }
 
-int uDsoSDKReadIniFile(char *szFilePathName)
+bool uDsoSDKReadIniFile(char *szFilePathName)
 {
     Settings s = settings;
     char line[256], key[64];
@@ -75,7 +76,7 @@ int uDsoSDKReadIniFile(char *szFilePathName)
 
 /* Arms one acquisition; the simulated signal is free-running, so each one starts at a later
  * phase than the one before, and it is complete at once. */
-int uDsoSDKCaptureEx(void)
+bool uDsoSDKCaptureEx(void)
 {
     if (!fOpen)
         return 0;
@@ -84,12 +85,12 @@ int uDsoSDKCaptureEx(void)
     return 1;
 }
 
-int uDsoSDKDataReady(void)
+bool uDsoSDKDataReady(void)
 {
     return fOpen && fReady;
 }
 
-int uDsoSDKStop(void)
+bool uDsoSDKStop(void)
 {
     if (!fOpen)
         return 0;
@@ -97,13 +98,13 @@ int uDsoSDKStop(void)
     return 1;
 }
 
-int uDsoSDKGetRecordLength(int *iRecordLength)
+bool uDsoSDKGetRecordLength(int *iRecordLength)
 {
     *iRecordLength = settings.iRecordLength;
     return 1;
 }
 
-int uDsoSDKGetVoltDiv(int iCh, int *iVoltDiv_uV)
+bool uDsoSDKGetVoltDiv(int iCh, int *iVoltDiv_uV)
 {
     if (iCh < 0 || iCh > 1)
         return 0;
@@ -113,7 +114,7 @@ int uDsoSDKGetVoltDiv(int iCh, int *iVoltDiv_uV)
 
 /* Writes the record length's samples of channel 1, then as many of channel 2, in uV, and each
  * channel's probe factor. */
-int uDsoSDKReadDbl_uv(int iDev, int *iFlag, double *lpdbDst, int *iProbe)
+bool uDsoSDKReadDbl_uv(int iDev, int *iFlag, double *lpdbDst, int *iProbe)
 {
     int ch, i, n = settings.iRecordLength;
 
