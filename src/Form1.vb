@@ -190,6 +190,7 @@ Public Class Form1
             e.Graphics.DrawLine(MypenGrid, iX, rect.Top, iX, rect.Bottom)
 
         Next i
+        MypenGrid.Dispose()
 
         'draw waveform
         Dim ptCommon(iRecLength - 1) As Point
