@@ -131,8 +131,6 @@ Public Class Form1
 
     Private Sub GetData()
 
-        Dim i As Integer = 0
-
         DSOSDK_Class.uDsoSDKGetRecordLength(iRecLength)
         ' Both channels share one array back to back, with channel 1 starting at iRecLength.
         ' ReDim's upper bound gives 2 * iRecLength + 1 elements: each channel's iRecLength samples
@@ -141,7 +139,7 @@ Public Class Form1
 
         ReDim iVoltDiv(2)
 
-        If DSOSDK_Class.uDsoSDKReadDbl_uv(i, 0, dbWaveData, iProbe) Then
+        If DSOSDK_Class.uDsoSDKReadDbl_uv(0, 0, dbWaveData, iProbe) Then
             fDataReady = True
 
             DSOSDK_Class.uDsoSDKGetVoltDiv(0, iVoltDiv(0))
