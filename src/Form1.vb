@@ -192,7 +192,6 @@ Public Class Form1
 
         'draw waveform
         Dim ptCommon(iRecLength - 1) As Point
-        Dim iLen As Integer = iRecLength
         Dim dbX As Double
 
         If fDataReady Then
@@ -200,14 +199,14 @@ Public Class Form1
                 For i = 0 To iRecLength - 1
 
                     ' Sample 0 lands on the left edge and sample iRecLength - 1 on the right edge.
-                    dbX = Convert.ToDouble(i) / Convert.ToDouble(iRecLength - 1) * rect.Width + rect.Left
+                    dbX = i / (iRecLength - 1) * rect.Width + rect.Left
                     ptCommon(i).X = dbX
 
-                    ' Channel iCh's samples start at index iLen * iCh. Dividing by the volts/div,
+                    ' Channel iCh's samples start at index iRecLength * iCh. Dividing by the volts/div,
                     ' by 5 and by the probe factor maps five divisions onto half the height. For
                     ' example, with iVoltDiv 1, probe 10 and a value of 50, Y = center - 1 *
                     ' height/2, the top edge. Y is subtracted because screen Y grows downward.
-                    ptCommon(i).Y = pointCenter.Y - dbWaveData(i + iLen * iCh) / iVoltDiv(iCh) / 5 / iProbe(iCh) * rect.Height / 2
+                    ptCommon(i).Y = pointCenter.Y - dbWaveData(i + iRecLength * iCh) / iVoltDiv(iCh) / 5 / iProbe(iCh) * rect.Height / 2
 
                 Next i
 
